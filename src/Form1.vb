@@ -1,0 +1,130 @@
+Imports System.IO
+Imports System.IO.File
+Imports Ionic.Zip
+
+Public Class Form1
+
+    Dim pliki As New List(Of String)
+
+    'Dodanie pliku do listy kopii bezpieczeństwa
+    Private Sub Dodaj_plik_Click(sender As Object, e As EventArgs) Handles Dodaj_plik.Click
+        DodajPlik.Title = "Dodaj plik do listy kopii  bezpieczeństwa"
+        DodajPlik.FileName = ""
+
+        Try
+            With DodajPlik
+                If .ShowDialog = Windows.Forms.DialogResult.OK Then
+
+
+                    Lista_plikow.Items.Add(.FileName)
+                    pliki.Add(.FileName)
+
+
+                End If
+            End With
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+
+    End Sub
+
+    'Dodanie folderu do listy kopii bezpieczeństwa
+    Private Sub Dodaj_Folder_Click(sender As Object, e As EventArgs) Handles Dodaj_Folder.Click
+
+        Try
+            With DodajFolder
+
+
+                If DodajFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+                    Lista_plikow.Items.Add(.SelectedPath)
+                    pliki.Add(.SelectedPath)
+                End If
+            End With
+        Catch ex As Exception
+            MsgBox(ex.ToString)
+        End Try
+
+
+    End Sub
+
+    'Usunięcie z listy zaznaczonych plików
+    Private Sub Usun_Click(sender As Object, e As EventArgs) Handles Usun.Click
+
+        For Each selected As ListViewItem In Lista_plikow.SelectedItems
+            Lista_plikow.Items.Remove(selected)
+        Next selected
+
+        ' The list is rebuilt from the remaining items so it matches the visible list.
+        pliki.Clear()
+
+        For Each item In Lista_plikow.Items
+            pliki.Add(item.text)
+        Next
+
+
+    End Sub
+
+
+    Dim folderDocelowySciezka As String
+
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Wykonaj_kopie.Click
+
+        Dim wersja As String = Format(Date.Now, "dd-MM-yyyy")
+        Dim katalogZapisu As String = folderDocelowySciezka + "\" + wersja + ".zip"
+
+        If pliki.Count > 0 Then
+            Using zip As New ZipFile()
+
+                ' An empty box leaves the archive unencrypted. The password must be set before
+                ' entries are added, because DotNetZip applies it only to entries added
+                ' afterwards.
+                If haslo.Text <> "" Then
+                    zip.Password = haslo.Text
+                End If
+
+                For Each item As String In pliki
+
+                    ' Paths that no longer exist on disk are skipped without a message.
+                    If File.Exists(item) Then
+                        ' All single files share the "pliki" folder, so a later file with the same
+                        ' name replaces the earlier entry.
+                        zip.UpdateFile(item, "pliki")
+                    ElseIf Directory.Exists(item) Then
+                        ' A folder is stored under its last path segment, so "C:\Dane\Zdjecia"
+                        ' becomes "Zdjecia" inside the archive.
+                        Dim nazwyPodkatalogow() = item.Split("\")
+                        zip.UpdateDirectory(item, nazwyPodkatalogow(nazwyPodkatalogow.Count - 1))
+                    End If
+
+                Next
+                zip.Save(katalogZapisu)
+            End Using
+        Else
+            MsgBox("Nie dodałeś żadnych plików do listy")
+        End If
+
+    End Sub
+
+
+    Private Sub Dodaj_folder_docelowy_Click(sender As Object, e As EventArgs) Handles Dodaj_folder_docelowy.Click
+
+            Try
+                With FolderDocelowy
+                    If FolderDocelowy.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+                        Scieszka_folderu_docelowego.Text = FolderDocelowy.SelectedPath
+                    folderDocelowySciezka = FolderDocelowy.SelectedPath
+                    ' The backup button stays disabled until a target folder is chosen, so the
+                    ' archive path always has a folder.
+                    Wykonaj_kopie.Enabled = True
+                End If
+                End With
+
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+            End Try
+
+    End Sub
+
+End Class
