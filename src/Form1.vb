@@ -93,7 +93,7 @@ Public Class Form1
                     ElseIf Directory.Exists(item) Then
                         ' A folder is stored under its last path segment, so "C:\Dane\Zdjecia"
                         ' becomes "Zdjecia" inside the archive.
-                        Dim nazwyPodkatalogow() = item.Split("\")
+                        Dim nazwyPodkatalogow() = item.Split(Path.DirectorySeparatorChar)
                         zip.UpdateDirectory(item, nazwyPodkatalogow(nazwyPodkatalogow.Count - 1))
                     End If
 
