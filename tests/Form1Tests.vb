@@ -24,7 +24,7 @@ Public Class Form1Tests
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
                                        Dim last = Application.OpenForms(Application.OpenForms.Count - 1)
-                                       If last.FindForm() IsNot button.FindForm() Then
+                                       If last IsNot button.FindForm() Then
                                            timer.Stop()
                                            opened = True
                                            answer(last)
