@@ -78,9 +78,10 @@ Public Class Form1
 
                 ' An empty box leaves the archive unencrypted. The password must be set before
                 ' entries are added, because DotNetZip applies it only to entries added
-                ' afterwards.
+                ' afterwards. Entries are encrypted with AES-256, not the weak legacy ZIP scheme.
                 If haslo.Text <> "" Then
                     zip.Password = haslo.Text
+                    zip.Encryption = EncryptionAlgorithm.WinZipAes256
                 End If
 
                 For Each item As String In pliki

@@ -144,7 +144,7 @@ Public Class Form1Tests
         Using zip = ZipFile.Read(Backup())
             Dim entry = Assert.Single(zip.Entries)
             Assert.Equal("pliki/kept.txt", entry.FileName)
-            Assert.True(entry.UsesEncryption)
+            Assert.Equal(EncryptionAlgorithm.WinZipAes256, entry.Encryption)
             Using stream As New MemoryStream()
                 entry.ExtractWithPassword(stream, "tajne")
                 Assert.Equal("kept.txt", Text.Encoding.UTF8.GetString(stream.ToArray()))
