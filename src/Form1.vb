@@ -74,6 +74,7 @@ Public Class Form1
         Dim katalogZapisu As String = folderDocelowySciezka + "\" + wersja + ".zip"
 
         If pliki.Count > 0 Then
+            Try
             Using zip As New ZipFile()
 
                 ' An empty box leaves the archive unencrypted. The password must be set before
@@ -101,6 +102,9 @@ Public Class Form1
                 Next
                 zip.Save(katalogZapisu)
             End Using
+            Catch ex As Exception
+                MsgBox(ex.ToString)
+            End Try
         Else
             MsgBox("Nie dodałeś żadnych plików do listy")
         End If

@@ -153,6 +153,13 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub WykonajKopieShowsMessageWhenTheArchiveCannotBeWritten()
+        AddFile(MakeFile("a.txt"))
+        Directory.Delete(ChooseTarget())
+        Assert.True(ClickAndAnswer(form.Wykonaj_kopie, Sub(box) ClickOn(box, "OK")))
+    End Sub
+
+    <Fact>
     Public Sub WykonajKopieWithEmptyListShowsMessageAndWritesNothing()
         Dim target = ChooseTarget()
         Assert.True(ClickAndAnswer(form.Wykonaj_kopie, Sub(box) ClickOn(box, "OK")))
