@@ -85,18 +85,32 @@ Public Class Form1
                     zip.Encryption = EncryptionAlgorithm.WinZipAes256
                 End If
 
-                For Each item As String In pliki
+                ' A path listed twice is stored once.
+                For Each item As String In pliki.Distinct()
 
                     ' Paths that no longer exist on disk are skipped without a message.
                     If File.Exists(item) Then
-                        ' All single files share the "pliki" folder, so a later file with the same
-                        ' name replaces the earlier entry.
-                        zip.UpdateFile(item, "pliki")
+                        ' All single files share the "pliki" folder; a file whose name is already
+                        ' taken there goes into "pliki (2)", "pliki (3)"... so none replaces another.
+                        Dim katalog As String = "pliki"
+                        Dim numer As Integer = 1
+                        While zip.ContainsEntry(katalog + "/" + Path.GetFileName(item))
+                            numer += 1
+                            katalog = "pliki (" & numer & ")"
+                        End While
+                        zip.UpdateFile(item, katalog)
                     ElseIf Directory.Exists(item) Then
                         ' A folder is stored under its last path segment, so "C:\Dane\Zdjecia"
-                        ' becomes "Zdjecia" inside the archive.
+                        ' becomes "Zdjecia" inside the archive, or "Zdjecia (2)"... when another
+                        ' folder already took that name.
                         Dim nazwyPodkatalogow() = item.Split(Path.DirectorySeparatorChar)
-                        zip.UpdateDirectory(item, nazwyPodkatalogow(nazwyPodkatalogow.Count - 1))
+                        Dim katalog As String = nazwyPodkatalogow(nazwyPodkatalogow.Count - 1)
+                        Dim numer As Integer = 1
+                        While zip.ContainsEntry(katalog + "/")
+                            numer += 1
+                            katalog = nazwyPodkatalogow(nazwyPodkatalogow.Count - 1) & " (" & numer & ")"
+                        End While
+                        zip.UpdateDirectory(item, katalog)
                     End If
 
                 Next

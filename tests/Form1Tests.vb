@@ -153,6 +153,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub WykonajKopieKeepsSameNamedFilesAndFoldersApart()
+        Dim a = MakeFile("a.txt"), innyA = MakeFile(Path.Combine("inny", "a.txt"))
+        MakeFile(Path.Combine("x", "Zdjecia", "z.jpg"))
+        MakeFile(Path.Combine("y", "Zdjecia", "z.jpg"))
+        AddFile(a)
+        AddFile(innyA)
+        AddFile(a)
+        ChooseFolder(form.Dodaj_Folder, form.DodajFolder, Path.Combine(dir, "x", "Zdjecia"))
+        ChooseFolder(form.Dodaj_Folder, form.DodajFolder, Path.Combine(dir, "y", "Zdjecia"))
+        Assert.Equal({"pliki (2)/a.txt", "pliki/a.txt", "Zdjecia (2)/z.jpg", "Zdjecia/z.jpg"}, Entries(Backup()))
+    End Sub
+
+    <Fact>
     Public Sub WykonajKopieShowsMessageWhenTheArchiveCannotBeWritten()
         AddFile(MakeFile("a.txt"))
         Directory.Delete(ChooseTarget())
