@@ -68,7 +68,7 @@ Public Class Form1
 
     Dim folderDocelowySciezka As String
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Wykonaj_kopie.Click
+    Private Sub Wykonaj_kopie_Click(sender As Object, e As EventArgs) Handles Wykonaj_kopie.Click
 
         Dim wersja As String = Format(Date.Now, "dd-MM-yyyy")
         Dim katalogZapisu As String = folderDocelowySciezka + "\" + wersja + ".zip"
