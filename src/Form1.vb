@@ -71,7 +71,7 @@ Public Class Form1
     Private Sub Wykonaj_kopie_Click(sender As Object, e As EventArgs) Handles Wykonaj_kopie.Click
 
         Dim wersja As String = Format(Date.Now, "dd-MM-yyyy")
-        Dim katalogZapisu As String = folderDocelowySciezka + "\" + wersja + ".zip"
+        Dim sciezkaArchiwum As String = folderDocelowySciezka + "\" + wersja + ".zip"
 
         If pliki.Count > 0 Then
             Try
@@ -114,7 +114,7 @@ Public Class Form1
                     End If
 
                 Next
-                zip.Save(katalogZapisu)
+                zip.Save(sciezkaArchiwum)
             End Using
             Catch ex As Exception
                 MsgBox(ex.ToString)
