@@ -92,25 +92,13 @@ Public Class Form1
                     If File.Exists(item) Then
                         ' All single files share the "pliki" folder; a file whose name is already
                         ' taken there goes into "pliki (2)", "pliki (3)"... so none replaces another.
-                        Dim katalog As String = "pliki"
-                        Dim numer As Integer = 1
-                        While zip.ContainsEntry(katalog + "/" + Path.GetFileName(item))
-                            numer += 1
-                            katalog = "pliki (" & numer & ")"
-                        End While
-                        zip.UpdateFile(item, katalog)
+                        zip.UpdateFile(item, WolnyKatalog(zip, "pliki", Path.GetFileName(item)))
                     ElseIf Directory.Exists(item) Then
                         ' A folder is stored under its last path segment, so "C:\Dane\Zdjecia"
                         ' becomes "Zdjecia" inside the archive, or "Zdjecia (2)"... when another
                         ' folder already took that name.
                         Dim nazwyPodkatalogow() = item.Split(Path.DirectorySeparatorChar)
-                        Dim katalog As String = nazwyPodkatalogow(nazwyPodkatalogow.Count - 1)
-                        Dim numer As Integer = 1
-                        While zip.ContainsEntry(katalog + "/")
-                            numer += 1
-                            katalog = nazwyPodkatalogow(nazwyPodkatalogow.Count - 1) & " (" & numer & ")"
-                        End While
-                        zip.UpdateDirectory(item, katalog)
+                        zip.UpdateDirectory(item, WolnyKatalog(zip, nazwyPodkatalogow(nazwyPodkatalogow.Count - 1), ""))
                     End If
 
                 Next
@@ -124,6 +112,19 @@ Public Class Form1
         End If
 
     End Sub
+
+
+    ' Returns the folder name inside the archive where the entry isn't taken yet: the name
+    ' itself, or "name (2)", "name (3)"... An empty entry probes the folder itself.
+    Private Function WolnyKatalog(zip As ZipFile, nazwa As String, wpis As String) As String
+        Dim katalog As String = nazwa
+        Dim numer As Integer = 1
+        While zip.ContainsEntry(katalog + "/" + wpis)
+            numer += 1
+            katalog = nazwa & " (" & numer & ")"
+        End While
+        Return katalog
+    End Function
 
 
     Private Sub Dodaj_folder_docelowy_Click(sender As Object, e As EventArgs) Handles Dodaj_folder_docelowy.Click
